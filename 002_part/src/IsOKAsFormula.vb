@@ -55,7 +55,7 @@ Public Class IsOKAsFormula
         If Fm.EndsWith(",") = True Then Fm = Fm.Substring(0, Fm.Length - 1)
         Dim Numbers() = Fm.Split(",")
         Dim s As String = ""
-        For Each str In Numbers 'この段階Fmの中には１文字の数字(*の次に２桁の場合も含む)と小数点と分数記録と・・・・が残っているはず。
+        For Each str As String In Numbers 'この段階Fmの中には１文字の数字(*の次に２桁の場合も含む)と小数点と分数記録と・・・・が残っているはず。
             s = s & str
         Next
 
