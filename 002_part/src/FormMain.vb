@@ -5,6 +5,7 @@ Public Class FormMain
 
     Private Const Quadrangle As String = "~" : Private Const RP As Single = 10
     Private Const MyF As String = "MyF" : Private MyFont As Font
+    Private Fpc As New System.Drawing.Text.PrivateFontCollection
 
     ''' <summary>
     ''' Msg, RightAns and Hint are parallel lists indexed by Odr. An empty RightAns entry marks a
@@ -80,10 +81,8 @@ Public Class FormMain
     End Sub
 
     Private Sub Skin()
-        Dim Fpc As New System.Drawing.Text.PrivateFontCollection
         Fpc.AddFontFile(Application.StartupPath & "\Parts\" & BaseFontName)
         MyFont = New Font(Fpc.Families(0), 13.0!)
-        Fpc.Dispose()
         Dim SP As Integer = 12
         Dim TxtW As Integer = 260
         Dim TxtH As Integer = 25
@@ -196,10 +195,11 @@ Public Class FormMain
     End Sub
 
     Private Sub Initialize()
-        TxtEq.Text = "" : TxtEq.Enabled = True : SetFocus(TxtEq.Handle)
+        TxtEq.Text = "" : TxtEq.Enabled = True : TxtEq.ReadOnly = False : SetFocus(TxtEq.Handle)
         If Course = "Challenge" Then
             ' In Challenge the method group stays disabled, with the recommended method checked,
             ' until an equation is typed and TxtEq_TextChanged enables it.
+            For Each Rb As RadioButton In GBHowToSolve.Controls : Rb.AutoCheck = True : Next
             GBHowToSolve.Enabled = False : RadioButton1.Checked = True
         End If
         BtnStart.Enabled = False : BtnNext.Enabled = False : LblRemain.Text = ""
@@ -792,9 +792,9 @@ ErrMsg:
 
     Private Sub PicProcess_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles PicProcess.Paint
         If Not Permit Then e.Graphics.Clear(SystemColors.Window) : Exit Sub
-        ' Initialize empties Process but not ProcessData, so this one-shot clear keeps the next
-        ' paint from redrawing the previous solution.
-        If GraphicsClear Then e.Graphics.Clear(SystemColors.Window) : GraphicsClear = False : Exit Sub
+        ' Initialize empties Process but not ProcessData, so this one-shot clear, and Permit = False
+        ' until new data is built, keep later paints from redrawing the previous solution.
+        If GraphicsClear Then e.Graphics.Clear(SystemColors.Window) : GraphicsClear = False : Permit = False : Exit Sub
         ' OY and OX are zero or negative; a negative value shifts the drawing up or left to scroll
         ' it.
         If OY < 0 Then e.Graphics.TranslateTransform(0, OY)
