@@ -55,7 +55,7 @@ Public Class BuildPaintData
         Dim LastStart As Single = 0 : Dim LastEqual As Single = 0
         For Each Line As String In Lines
             For Each OneLine As String In Line.Replace(vbCrLf, vbCr).Split(CChar(vbCr))
-                '「$」は上の行の式の始め、「&」は上の行の「=」にそろえる。
+                '「$」は上の行の式の始め、「&」は上の行の「=」にそろえる。色の印(ð～õ)は以後の文字の色を変え、行が変わると黒に戻る。
                 Dim X As Single = 0
                 If OneLine.StartsWith(EqAlign) Then X = LastStart : OneLine = OneLine.Substring(1)
                 If OneLine.StartsWith(EqSp) Then X = LastEqual : OneLine = OneLine.Substring(1)

@@ -31,6 +31,7 @@ Public Class FormMainTests
             Dim Messages As List(Of String) = AnswerMessages(Sub() Main.BtnStart.PerformClick())
             Assert.Equal({"「=」が2個あります。" & vbCrLf & "「==」が不適切です。" & vbCrLf & "もう一度式を入れ直してください。"}, Messages)
             Assert.Empty(Field(Of List(Of String))(Main, "Process"))
+            Assert.False(Main.BtnNext.Enabled)
             Assert.Equal("", Main.TxtEq.Text)
             Assert.False(Main.TxtEq.ReadOnly)
         Finally
