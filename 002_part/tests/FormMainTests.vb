@@ -67,6 +67,15 @@ Public Class FormMainTests
             Main.BtnStart.PerformClick()
             Main.もう一度AToolStripMenuItem.PerformClick()
             Assert.Empty(Field(Of List(Of String))(Main, "Process"))
+            '消した後に何度描き直しても、前の解き方は出てこない。
+            Using Picture As New Drawing.Bitmap(Main.PicProcess.Width, Main.PicProcess.Height), G As Drawing.Graphics = Drawing.Graphics.FromImage(Picture)
+                Dim OnPaint = GetType(Control).GetMethod("OnPaint", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                For Each Paint As Integer In {1, 2}
+                    G.Clear(Drawing.Color.Red)
+                    OnPaint.Invoke(Main.PicProcess, {New PaintEventArgs(G, Main.PicProcess.ClientRectangle)})
+                    Assert.Equal(Drawing.SystemColors.Window.ToArgb, Picture.GetPixel(60, 40).ToArgb)
+                Next
+            End Using
             Assert.False(Main.TxtEq.ReadOnly)
             Assert.True(Main.RadioButton1.Checked)
             Assert.False(Main.RadioButton4.Checked)
