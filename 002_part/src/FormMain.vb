@@ -5,6 +5,7 @@ Public Class FormMain
 
     Private Const Quadrangle As String = "~" : Private Const RP As Single = 10
     Private Const MyF As String = "MyF" : Private MyFont As Font
+    ' MyFont, which TxtEq, TxtMyAns and LblDmy keep using, needs its collection for the form's life.
     Private Fpc As New System.Drawing.Text.PrivateFontCollection
 
     ''' <summary>
