@@ -31,16 +31,24 @@ Public Class Form1
     Private Sub Form1_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
         '一応、初期化で一回フォーカスセットして裏へ回すようにする
         Dim titleName As String = "２次方程式指南"
-        Call AppActivate(titleName)
+        ' Without the tutor's window the keyboard stays up, and a later click finds it.
+        Try
+            Call AppActivate(titleName)
+        Catch ex As ArgumentException
+        End Try
         Me.Select()
     End Sub
 
     Private Sub Btn_Click(sender As Object, e As EventArgs)
 
         Dim titleName As String = "２次方程式指南"
-        ' SendKeys types into the active window, so the target is activated first; this throws if
-        ' no window has this title.
-        Call AppActivate(titleName)
+        ' SendKeys types into the active window, so the target is activated first; with no window
+        ' of this title there is nowhere to type, and the click is dropped.
+        Try
+            Call AppActivate(titleName)
+        Catch ex As ArgumentException
+            Exit Sub
+        End Try
 
         Dim btn As Button = DirectCast(sender, Button)
 

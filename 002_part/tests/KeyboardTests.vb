@@ -7,22 +7,30 @@ Public Class KeyboardTests
         Return Process.Start(New ProcessStartInfo("mono", """" & Exe & """") With {.UseShellExecute = False, .RedirectStandardError = True})
     End Function
 
+    Private Shared Sub StaysUp(ByVal Keyboard As Process)
+        Try
+            Assert.False(Keyboard.WaitForExit(5000))
+        Finally
+            If Not Keyboard.HasExited Then Keyboard.Kill()
+        End Try
+    End Sub
+
     <Fact>
-    Public Sub KeyboardStaysUpWhileTheTutorIsOpenAndStopsWithoutIt()
-        Dim Keyboard As Process = Nothing
+    Public Sub KeyboardStaysUpWithOrWithoutTheTutorWindow()
         Try
             OpenCourse("RBChallenge")
             Application.DoEvents()
-            Keyboard = StartKeyboard()
-            Assert.False(Keyboard.WaitForExit(5000))
+            StaysUp(StartKeyboard())
         Finally
-            If Keyboard IsNot Nothing AndAlso Not Keyboard.HasExited Then Keyboard.Kill()
             CloseForms()
         End Try
         Application.DoEvents()
-        Keyboard = StartKeyboard()
-        Assert.True(Keyboard.WaitForExit(15000))
-        Assert.Contains("ArgumentException: Process '２次方程式指南' was not found.", Keyboard.StandardError.ReadToEnd)
+        StaysUp(StartKeyboard())
+        '窓が無いときに押したキーは捨てられる。
+        Using Keyboard As New SoftwareKeyboard.Form1
+            Keyboard.Show()
+            CType(Keyboard.Controls("Btn1"), Button).PerformClick()
+        End Using
     End Sub
 
 End Class
