@@ -34,6 +34,7 @@ Public Class IsQuadratic
         If r.IsMatch(Fm) = True Then
             Me.IsOK = False
             Me.WarningMsg = "２次方程式を解く問題としては不適切です。"
+            Exit Sub
         End If
         Me.GetStandardEquation(Fm)
         ' The standard form must read like "+axx+bx+c=+0": explicit signs, whole-number

@@ -356,13 +356,13 @@ Module MathMethodsBasic
         Else
             TakeApart(Fm)
             Dim cL As String() = Element
-            Dim gd As Integer = 1
+            Dim gd As Integer = 0
             For Each item In cL
                 If item <> "=" Then
                     gd = GCD(gd, CInt(CoTrim(item)))
                 End If
             Next
-            If gd <> 1 Then
+            If gd > 1 Then
                 Fm = ""
                 For Each item In cL
                     If item <> "=" Then

@@ -271,12 +271,17 @@ Public Class QuadraticEq
             Dim N As Integer()
             N = GetCoefficientsOfQuadraticEq(Fm)
             ' With b and c both nonzero the constant is moved first; with c = 0 the equation is
-            ' already x²+bx=0. When b = 0 neither jump is taken and execution falls through to
-            ' PerfectSquare.
+            ' already x²+bx=0. When only b = 0 the constant moves right, so ax²+c=0 becomes ax²=-c;
+            ' then execution falls through to PerfectSquare.
             If N(1) <> 0 AndAlso N(2) <> 0 Then
                 GoTo TransposeConstant
             ElseIf N(1) <> 0 AndAlso N(2) = 0 Then
                 GoTo SolveUsingPerfectSquare
+            ElseIf N(1) = 0 AndAlso N(2) <> 0 Then
+                Msg.Add("左辺の定数を移項すると")
+                Hint.Add("")
+                Fm = GetStandardPerfectSquareExpression(Fm)
+                RightAns.Add(Fm)
             End If
         Else
             'x²=d (d>0)

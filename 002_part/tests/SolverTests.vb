@@ -19,7 +19,7 @@ Public Class SolverTests
     <Theory>
     <InlineData("x²+1", 1, False, "「=」がありません。")>
     <InlineData("2x+1=0", 1, False, "２次方程式ではありません。")>
-    <InlineData("x²=0", 1, True, "２次方程式を解く問題としては不適切です。")>
+    <InlineData("x²=0", 1, False, "２次方程式を解く問題としては不適切です。")>
     <InlineData("x²+x+1=0", 4, True, "この２次方程式は解を持ちません。")>
     <InlineData("x²+x-1=0", 3, True, "因数分解では解けません。")>
     <InlineData("x²+x-1=0", 4, True, "")>
@@ -29,10 +29,18 @@ Public Class SolverTests
         Assert.Equal(Warning, Q.ResultWarningMsg)
     End Sub
 
+    <Fact>
+    Public Sub ClearEquationDividesByTheCommonFactor()
+        Dim Fm As String = "+2xx+4x-6=+0"
+        MathMethodsBasic.ClearEquation(Fm)
+        Assert.Equal("+1xx+2x-3=+0", Fm)
+    End Sub
+
     <Theory>
     <InlineData(1, "x²-5x+6=0", "答　x=3,x=2", "(x-3)(x-2)=0;x-3=0|x-2=0;x=3,x=2", 1)>
     <InlineData(1, "x²=12", "答　x=\2r3", "x=\r12;x=\2r3", 1)>
     <InlineData(2, "x²+8x+10=0", "答　x=-4\r6", "x²+8x=-10;x²+8x+4²=-10+4²;(x+4)²=6;x+4=\r6;x=-4\r6", 2)>
+    <InlineData(2, "3x²=x²+8", "答　x=\2", "3x²-x²-8=0;2x²-8=0;x²-4=0;x²=4;x=\2", 2)>
     <InlineData(3, "(x+1)²=4", "答　x=1,x=-3", "x²+2x+1=4;x²+2x+1-4=0;x²+2x-3=0;(x-1)(x+3)=0;x-1=0|x+3=0;x=1,x=-3", 3)>
     <InlineData(4, "3x²+5x+1=0", "答　x=[-5\r13]/6", "x=[-5\r[5²-4*3*1]]/[2*3];x=[-5\r13]/6", 1)>
     Public Sub QuadraticEqSolvesByTheMethod(ByVal Method As Integer, ByVal Fm As String, ByVal Answer As String, ByVal Steps As String, ByVal HelpTimes As Integer)
