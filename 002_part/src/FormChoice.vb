@@ -91,15 +91,20 @@ Public Class FormChoice
         With CType(sender, RadioButton)
             .Cursor = Cursors.Hand
             .ForeColor = Color.Blue
-            ' Builds a bold copy of the current font; leaving the button restores Regular.
+            ' Builds a bold copy of the current font, and frees the one it replaces; leaving the
+            ' button restores Regular the same way.
+            Dim Old As Font = .Font
             .Font = New Font(.Font, FontStyle.Bold)
+            Old.Dispose()
         End With
     End Sub
 
     Private Sub RB_MouseLeave(sender As Object, e As EventArgs)
         With CType(sender, RadioButton)
             .ForeColor = SystemColors.ControlText
+            Dim Old As Font = .Font
             .Font = New Font(.Font, FontStyle.Regular)
+            Old.Dispose()
         End With
     End Sub
 

@@ -498,7 +498,7 @@ ErrMsg:
                 End If
             End If
 
-            If AnsCheck.Contains(",") Then
+            If AnsCheck.Contains(",") AndAlso Not IsCorrect Then
                 Dim PP As Integer = AnsCheck.IndexOf(",")
                 Dim PT As String = AnsCheck.Substring(0, PP)
                 Dim PT1 As String = AnsCheck.Substring(PP + 1)
@@ -712,7 +712,7 @@ ErrMsg:
         ' F1 solves the whole equation without checking answers. Every step up to "end" is added
         ' in order, then EndHandling closes it.
         If TxtEq.Text <> "" AndAlso e.KeyCode = Keys.F1 Then
-            Main()
+            CanSolve = True : Main()
             If Not CanSolve Then CanSolve = True : Initialize() : Exit Sub
             Dim Od As Integer = 0
             ' Relies on the "end" sentinel in RightAns.
@@ -847,7 +847,7 @@ ErrMsg:
                 e.Graphics.DrawLine(Pens.Black, PointL, PointR)
             End If
         Next
-        Fpc.Dispose() : MyFont.Dispose()
+        Fpc.Dispose() : MyFont.Dispose() : Getsugaku11.Dispose()
     End Sub
 
     Private Sub PicAdvice_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles PicAdvice.Paint
@@ -888,7 +888,7 @@ ErrMsg:
                 e.Graphics.DrawString(Ltrs, Ft, OneBrush, EX, EY)
             Next
         Next
-        Fpc.Dispose() : MyFont.Dispose()
+        Fpc.Dispose() : MyFont.Dispose() : Getsugaku11.Dispose()
     End Sub
 
 #Region "縦スクロールバーの再表示"
@@ -936,8 +936,8 @@ ErrMsg:
 
     Private Sub SetVSBAdvice()
         MaxOYAdvice = PicAdvice.Height - GetWorldHeight(AdviceData)
-        ' Moves a tall hint so its bottom part is in view; VSBAdvice is not enabled here.
-        If MaxOYAdvice < 0 Then OYAdvice = MaxOYAdvice
+        ' Moves a tall hint so its bottom part is in view, with VSBAdvice enabled to scroll back up.
+        If MaxOYAdvice < 0 Then OYAdvice = MaxOYAdvice : VSBAdvice.Enabled = True : VSBAdvice.Value = VSBAdvice.Maximum
     End Sub
 
     Private Sub VSBProcess_Scroll(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles VSBProcess.Scroll

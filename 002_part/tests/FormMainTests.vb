@@ -86,6 +86,27 @@ Public Class FormMainTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub AHintTallerThanItsBoxCanBeScrolledUp()
+        Try
+            Dim Main As FormMain = OpenCourse("RBChallenge")
+            Main.TxtEq.Text = "4(x+2)²=7"
+            Main.BtnStart.PerformClick()
+            For Each Answer As String In {"(x+2)²=7/4", "x+2=\r[7/4]"}
+                Do While Main.BtnNext.Enabled : Main.BtnNext.PerformClick() : Loop
+                Main.TxtMyAns.Text = Answer
+                Main.BtnJudge.PerformClick()
+            Next
+            Assert.False(Main.VSBAdvice.Enabled)
+            '５行のヒントは欄に収まらない。
+            Main.BtnNext.PerformClick()
+            Assert.True(Main.VSBAdvice.Enabled)
+            Assert.Equal(Main.VSBAdvice.Maximum, Main.VSBAdvice.Value)
+        Finally
+            CloseForms()
+        End Try
+    End Sub
+
     <Theory>
     <InlineData("(x-3)(x-2)=0", "(x-3)(x-2)=0", True)>
     <InlineData("(x-3)(x-2)=0", "(x-2)(x-3)=0", True)>
