@@ -23,11 +23,7 @@ Public Class BuildPaintDataTests
             Main.TxtEq.Text = "3x²+5x+1=0"
             Main.RadioButton4.Checked = True
             Main.BtnStart.PerformClick()
-            For Each Typed As String In {"x=[-5\r[5²-4*3*1]]/[2*3]", "x=[-5\r13]/6"}
-                Do While Main.BtnNext.Enabled : Main.BtnNext.PerformClick() : Loop
-                Main.TxtMyAns.Text = Typed
-                Main.BtnJudge.PerformClick()
-            Next
+            AnswerSteps(Main, "x=[-5\r[5²-4*3*1]]/[2*3]", "x=[-5\r13]/6")
             Dim Lines As List(Of List(Of String())) = Field(Of List(Of String))(Main, "ProcessData").Select(Function(L) Cells(L)).ToList
             Assert.Equal(Field(Of List(Of String))(Main, "Process").Count, Lines.Count)
             For I As Integer = 1 To Lines.Count - 1

@@ -9,11 +9,7 @@ Public Class FormMainTests
             Main.TxtEq.Text = "x²-5x+6=0"
             Main.BtnStart.PerformClick()
             '因数の順序、「または」の前後、「,」の前後を入れ替えた答えも正解になる。
-            For Each Answer As String In {"(x-2)(x-3)=0", "x-2=0|x-3=0", "x=2,x=3"}
-                Do While Main.BtnNext.Enabled : Main.BtnNext.PerformClick() : Loop
-                Main.TxtMyAns.Text = Answer
-                Main.BtnJudge.PerformClick()
-            Next
+            AnswerSteps(Main, "(x-2)(x-3)=0", "x-2=0|x-3=0", "x=2,x=3")
             Dim Process As List(Of String) = Field(Of List(Of String))(Main, "Process")
             Assert.Equal("     答　x=3,x=2", Process.Last)
             Assert.Contains("答", Field(Of List(Of String))(Main, "ProcessData").Last)
@@ -92,11 +88,7 @@ Public Class FormMainTests
             Dim Main As FormMain = OpenCourse("RBChallenge")
             Main.TxtEq.Text = "4(x+2)²=7"
             Main.BtnStart.PerformClick()
-            For Each Answer As String In {"(x+2)²=7/4", "x+2=\r[7/4]"}
-                Do While Main.BtnNext.Enabled : Main.BtnNext.PerformClick() : Loop
-                Main.TxtMyAns.Text = Answer
-                Main.BtnJudge.PerformClick()
-            Next
+            AnswerSteps(Main, "(x+2)²=7/4", "x+2=\r[7/4]")
             Assert.False(Main.VSBAdvice.Enabled)
             '５行のヒントは欄に収まらない。
             Main.BtnNext.PerformClick()

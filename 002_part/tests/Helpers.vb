@@ -22,6 +22,17 @@ Module Helpers
     End Function
 
     ''' <summary>
+    ''' Goes through the steps of the started equation, typing each answer in turn and judging it.
+    ''' </summary>
+    Public Sub AnswerSteps(ByVal Main As FormMain, ByVal ParamArray Answers As String())
+        For Each Answer As String In Answers
+            Do While Main.BtnNext.Enabled : Main.BtnNext.PerformClick() : Loop
+            Main.TxtMyAns.Text = Answer
+            Main.BtnJudge.PerformClick()
+        Next
+    End Sub
+
+    ''' <summary>
     ''' Closes FormMain, which shows FormChoice again, then FormChoice.
     ''' </summary>
     Public Sub CloseForms()
