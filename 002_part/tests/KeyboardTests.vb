@@ -4,7 +4,7 @@ Public Class KeyboardTests
 
     Private Shared Function StartKeyboard() As Process
         Dim Exe As String = IO.Path.Combine(Application.StartupPath, "Parts", "SoftwareKeyboard.exe")
-        Return Process.Start(New ProcessStartInfo("mono", """" & Exe & """") With {.UseShellExecute = False, .RedirectStandardError = True})
+        Return Process.Start(New ProcessStartInfo("mono", """" & Exe & """") With {.UseShellExecute = False})
     End Function
 
     Private Shared Sub StaysUp(ByVal Keyboard As Process)
