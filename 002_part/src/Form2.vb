@@ -5,7 +5,7 @@ Public Class Form2
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
 
-        Dim Hwnd As Integer
+        Dim MyMethod As Integer
 
         '同階層のファイルを取得
         Dim StrReader As New StreamReader(Application.StartupPath &
@@ -19,15 +19,15 @@ Public Class Form2
         Call OElements.RemoveAt(0)
 
         '２次方程式が入ったリストと正しい解の対応付け
-        Dim ElementList As New List(Of String)()
-        Dim ElementListItems As New List(Of String)()
+        Dim EquationList As New List(Of String)()
+        Dim RightAnsList As New List(Of String)()
         ' 1行ずつ列に分解してリストへ
         For Each SLine As String In OElements
             ' Every line needs at least two comma-separated columns: the equation, then the
             ' expected answer. This split is outside the Try, so a short line stops the whole run.
             Dim Items As String() = SLine.Split(","c)
-            ElementList.Add(Items(0))
-            ElementListItems.Add(Items(1))
+            EquationList.Add(Items(0))
+            RightAnsList.Add(Items(1))
         Next
 
         '  初期表示--------------------------------------------------
@@ -47,27 +47,27 @@ Public Class Form2
             If RBtn.Checked = True Then
                 ' The solving method is the last character of the checked button's name, so
                 ' RadioButton1 to RadioButton4 give 1 to 4; renaming a button changes this. If no
-                ' button is checked, Hwnd stays 0.
-                Hwnd = CInt(RBtn.Name.Substring(RBtn.Name.Length - 1, 1))
+                ' button is checked, MyMethod stays 0.
+                MyMethod = CInt(RBtn.Name.Substring(RBtn.Name.Length - 1, 1))
             End If
         Next
 
         Dim IdxA As Integer = 0
-        For Each OutputLine As String In ElementList
+        For Each OutputLine As String In EquationList
             ROW = TBL.NewRow '行を追加
 
             ROW(0) = OutputLine '２次方程式出力
 
             Dim OKAsFormula As New IsOKAsFormula(OutputLine)
-            Dim HashtbAsFormula As Boolean
-            HashtbAsFormula = OKAsFormula.ResultIsCorrect()
+            Dim IsFormula As Boolean
+            IsFormula = OKAsFormula.ResultIsCorrect()
 
-            If HashtbAsFormula = True Then
+            If IsFormula = True Then
                 '数式判定
                 ROW(1) = "○"
                 '２次式判定
                 Try
-                    Dim OKAsQuadratic As New IsQuadratic(OutputLine, Hwnd)
+                    Dim OKAsQuadratic As New IsQuadratic(OutputLine, MyMethod)
                     Dim OKAsQuadraticMsg As String
                     OKAsQuadraticMsg = OKAsQuadratic.ResultWarningMsg()
 
@@ -76,12 +76,12 @@ Public Class Form2
                         ROW(2) = OKAsQuadraticMsg
                         ' Rows that were not solved still show the expected answer, and their
                         ' verdict column stays empty.
-                        ROW(4) = ElementListItems(IdxA)
+                        ROW(4) = RightAnsList(IdxA)
 
                         'エラー無し！解が計算できる場合------------------------
                     Else
 
-                        Dim QuadraticEq As New QuadraticEq(Hwnd, OutputLine)
+                        Dim QuadraticEq As New QuadraticEq(MyMethod, OutputLine)
                         ROW(2) = "○"
 
                         '２次方程式の解を算出
@@ -108,24 +108,24 @@ Public Class Form2
                         End If
 
                         '一括検証用
-                        ROW(4) = ElementListItems(IdxA)
+                        ROW(4) = RightAnsList(IdxA)
 
-                        If ROW(3).Equals(ElementListItems(IdxA)) Then
+                        If ROW(3).Equals(RightAnsList(IdxA)) Then
                             ROW(5) = "○"
                         Else
 
                             '正しい解を配列に
-                            Dim StrArrayIn_Stlb As String() =
-                                ElementListItems(IdxA).Split("&"c)
-                            Dim StrArrayIn_Stlb1 As String = StrArrayIn_Stlb(0).Trim()
-                            If StrArrayIn_Stlb.Length = 2 Then
-                                Dim StrArrayIn_Stlb2 As String = StrArrayIn_Stlb(1).Trim()
-                                ElementListItems(IdxA) = StrArrayIn_Stlb2 & " & " & StrArrayIn_Stlb1
+                            Dim RightAnsArray As String() =
+                                RightAnsList(IdxA).Split("&"c)
+                            Dim RightAns1 As String = RightAnsArray(0).Trim()
+                            If RightAnsArray.Length = 2 Then
+                                Dim RightAns2 As String = RightAnsArray(1).Trim()
+                                RightAnsList(IdxA) = RightAns2 & " & " & RightAns1
                             Else
-                                ElementListItems(IdxA) = StrArrayIn_Stlb1
+                                RightAnsList(IdxA) = RightAns1
                             End If
 
-                            If ROW(3).ToString = ElementListItems(IdxA) Then
+                            If ROW(3).ToString = RightAnsList(IdxA) Then
                                 ROW(5) = "○"
                             Else
                                 ROW(5) = "✕"
@@ -138,13 +138,13 @@ Public Class Form2
                 Catch ex As Exception
                     ROW(2) = "✕"
                     ROW(3) = ""
-                    ROW(4) = ElementListItems(IdxA)
+                    ROW(4) = RightAnsList(IdxA)
                 End Try
 
             Else
                 '数式判定しない場合
                 ROW(1) = "✕"
-                ROW(4) = ElementListItems(IdxA)
+                ROW(4) = RightAnsList(IdxA)
             End If
 
             Call TBL.Rows.Add(ROW)
@@ -156,10 +156,10 @@ Public Class Form2
         DataGridView1.DataSource = TBL
 
         '行の見出しを１から開始
-        For IdxPlusOne As Integer =
+        For Idx As Integer =
         0 To DataGridView1.Rows.Count - 1
-            DataGridView1.Rows.Item(IdxPlusOne).HeaderCell.Value =
-            (IdxPlusOne + 1).ToString()
+            DataGridView1.Rows.Item(Idx).HeaderCell.Value =
+            (Idx + 1).ToString()
         Next
 
         DataGridView1.AutoResizeRowHeadersWidth(
