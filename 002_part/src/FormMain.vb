@@ -47,8 +47,7 @@ Public Class FormMain
         TxtEq.ReadOnly = True : TxtEq.BackColor = SystemColors.Window
         BtnStart.Select() : BtnNextEquation.FlatStyle = FlatStyle.Standard
         BtnNextEquation.Enabled = False
-        Dim OneCourse As String = Course
-        Select Case OneCourse
+        Select Case Course
             Case "Sqrt" : RadioButton2.Checked = True
             Case "Solfm" : RadioButton4.Checked = True
             Case "Fact" : RadioButton3.Checked = True
@@ -68,7 +67,7 @@ Public Class FormMain
         問題シートPToolStripMenuItem.Enabled = False
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FormMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Course must be read before Skin, which lays out by course. Initialize must run before
         ' SetQuestion, since it clears TxtEq, and setting TxtEq.Text then enables Start.
         Course = FormChoice.Course : Skin() : Initialize()
@@ -76,8 +75,8 @@ Public Class FormMain
             Dim BQ As New BuildQuestion(Course)
             Equation = BQ.ResultEquation : SetQuestion()
         End If
-        ' Challenge starts with an empty equation box, so a tooltip points to it. Form1_Move hides
-        ' it because it would not follow the window.
+        ' Challenge starts with an empty equation box, so a tooltip points to it. FormMain_Move
+        ' hides it because it would not follow the window.
         If Course = "Challenge" Then ToolTip1.Show("ここに解きたい２次方程式を入力します。", LblEq, 0, 0)
     End Sub
 
@@ -187,7 +186,7 @@ Public Class FormMain
         Else
             BtnNextEquation.Visible = False
         End If
-        ' The window position is restored here and saved in Form1_Closed.
+        ' The window position is restored here and saved in FormMain_Closed.
         Left = My.Settings.Left : Top = My.Settings.Top
         ClientSize = New Size(PicAdvice.Location.X + PicAdvice.Width + SP, _
                               PicProcess.Location.Y + PicProcess.Height + SP)
@@ -226,8 +225,7 @@ Public Class FormMain
                 If Btn.Checked Then MyMethod = Btn.Name.Substring(Btn.Name.Length - 1, 1)
             Next
         Else
-            Dim OneCourse As String = Course
-            Select Case OneCourse
+            Select Case Course
                 ' These numbers match the radio buttons that SetQuestion checks for each course.
                 Case "Sqrt" : MyMethod = 2
                 Case "Solfm" : MyMethod = 4
@@ -421,7 +419,7 @@ ErrMsg:
         KotaeLineMeasure = MaxX + 14.3!
         KotaeLineYL = MaxY + LFU
         Process.RemoveAt(Process.Count - 1)
-        Process.Add(Space(5) & Msg(LastMessageIndex))
+        Process.Add(Space(KotaeStart) & Msg(LastMessageIndex))
         BuildProcess = New BuildPaintData(Process, PicProcess)
         ProcessData = BuildProcess.Result()
         Permit = True : PicProcess.Invalidate() : SetVSBProcess() : SetHSBProcess()
@@ -525,11 +523,11 @@ ErrMsg:
         Select Case e.KeyChar
             Case "^" : e.Handled = True : e.KeyChar = Chr(0) : IsPushedHat = True : Exit Sub
         End Select
-        Dim Inbut As TextBox = CType(sender, TextBox)
-        Dim Loc As Integer = Inbut.SelectionStart
+        Dim TxtInput As TextBox = CType(sender, TextBox)
+        Dim Loc As Integer = TxtInput.SelectionStart
         ' IsComplete is True when the caret is at the end; only then do "[" and "(" get a closing
         ' partner.
-        If Inbut.SelectionStart = Inbut.TextLength Then IsComplete = True
+        If TxtInput.SelectionStart = TxtInput.TextLength Then IsComplete = True
         If IsPushedHat And e.KeyChar = "2" Then
             e.KeyChar = "²"
             IsPushedHat = False : Exit Sub
@@ -549,21 +547,21 @@ ErrMsg:
             Case "[", "("
                 ' The partner is written at the caret and the caret is stepped back, so the typed
                 ' bracket lands in front of it.
-                If e.KeyChar = "[" AndAlso IsComplete Then Inbut.SelectedText = "]" : Inbut.SelectionStart -= 1
-                If e.KeyChar = "(" AndAlso IsComplete Then Inbut.SelectedText = ")" : Inbut.SelectionStart -= 1
+                If e.KeyChar = "[" AndAlso IsComplete Then TxtInput.SelectedText = "]" : TxtInput.SelectionStart -= 1
+                If e.KeyChar = "(" AndAlso IsComplete Then TxtInput.SelectedText = ")" : TxtInput.SelectionStart -= 1
             ' Backspace between an empty "[]" or "()" removes both characters at once.
             Case Chr(Keys.Back)
-                If Loc > 0 AndAlso Loc < Inbut.Text.Length Then
-                    With Inbut.Text
+                If Loc > 0 AndAlso Loc < TxtInput.Text.Length Then
+                    With TxtInput.Text
                         Dim LastCh As String = .Substring(Loc - 1, 1)
                         Dim NextCh As String = .Substring(Loc, 1)
                         If LastCh = "[" And NextCh = "]" Then
-                            Inbut.Text = .Substring(0, Loc - 1) & .Substring(Loc + 1)
-                            Inbut.SelectionStart = Loc - 1 : e.Handled = True
-                        ElseIf Loc < Inbut.Text.Length Then
+                            TxtInput.Text = .Substring(0, Loc - 1) & .Substring(Loc + 1)
+                            TxtInput.SelectionStart = Loc - 1 : e.Handled = True
+                        ElseIf Loc < TxtInput.Text.Length Then
                             If LastCh = "(" And NextCh = ")" Then
-                                Inbut.Text = .Substring(0, Loc - 1) & .Substring(Loc + 1)
-                                Inbut.SelectionStart = Loc - 1 : e.Handled = True
+                                TxtInput.Text = .Substring(0, Loc - 1) & .Substring(Loc + 1)
+                                TxtInput.SelectionStart = Loc - 1 : e.Handled = True
                             End If
                         End If
                     End With
@@ -645,7 +643,7 @@ ErrMsg:
 
     Private Sub 操作説明MToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
     Handles 操作説明MToolStripMenuItem.Click
-        Dim UseHelp As Diagnostics.Process = Diagnostics.Process.Start(Application.StartupPath & "\Parts\index.html")
+        Diagnostics.Process.Start(Application.StartupPath & "\Parts\index.html")
     End Sub
 
     Private Sub バージョン情報ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
@@ -653,7 +651,7 @@ ErrMsg:
         Dim SV As New AboutBox1 : SV.ShowDialog(Me)
     End Sub
 
-    Private Sub Form1_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Closed
+    Private Sub FormMain_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Closed
         My.Settings.Left = Me.Left : My.Settings.Top = Me.Top
         Dim Arr As Diagnostics.Process()
         Dim SoftwareKeyBoardPrcs As Diagnostics.Process = Nothing
@@ -703,7 +701,7 @@ ErrMsg:
         e.DrawBackground() : ToolTip2.BackColor = Color.AliceBlue : ToolTip2.ForeColor = Color.Red : e.DrawText()
     End Sub
 
-    Private Sub Form1_Move(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Move
+    Private Sub FormMain_Move(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Move
         ToolTip1.Hide(LblEq)
     End Sub
 
@@ -718,10 +716,10 @@ ErrMsg:
             ' Relies on the "end" sentinel in RightAns.
             Do Until RightAns(Od) = "end"
                 Process.Add(Msg(Od))
-                Dim RANA As String = RightAns(Od)
-                If RANA <> "" Then
-                    If RANA.Contains("|") Then RANA = RANA.Replace("|", " または ")
-                    Process.Add(Space(3) & RANA)
+                Dim OneAns As String = RightAns(Od)
+                If OneAns <> "" Then
+                    If OneAns.Contains("|") Then OneAns = OneAns.Replace("|", " または ")
+                    Process.Add(Space(3) & OneAns)
                 End If
                 Od += 1
             Loop
@@ -811,7 +809,7 @@ ErrMsg:
         Dim Fpc As New System.Drawing.Text.PrivateFontCollection
         Fpc.AddFontFile(Application.StartupPath & "\Parts\" & BaseFontName)
         MyFont = New Font(Fpc.Families(0), 12.5!)
-        Dim Getsugaku11 As New Font("メイリオ", FontSize)
+        Dim MeiryoFont As New Font("メイリオ", FontSize)
         For Each IndividualList As String In ProcessData
             Dim Cells As String() = IndividualList.Split("#")
             For Each Cell As String In Cells
@@ -819,7 +817,7 @@ ErrMsg:
                 Dim Ltrs As String = Data(0)
                 Dim FontStyle As String = Data(1)
                 Dim Ft As Font
-                If FontStyle = MyF Then : Ft = MyFont : Else : Ft = Getsugaku11 : End If
+                If FontStyle = MyF Then : Ft = MyFont : Else : Ft = MeiryoFont : End If
                 Dim SCRNum As String = Data(2)
                 ' An unknown colour code leaves the brush black here, while PicAdvice_Paint falls
                 ' back to yellow.
@@ -847,7 +845,7 @@ ErrMsg:
                 e.Graphics.DrawLine(Pens.Black, PointL, PointR)
             End If
         Next
-        Fpc.Dispose() : MyFont.Dispose() : Getsugaku11.Dispose()
+        Fpc.Dispose() : MyFont.Dispose() : MeiryoFont.Dispose()
     End Sub
 
     Private Sub PicAdvice_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles PicAdvice.Paint
@@ -863,7 +861,7 @@ ErrMsg:
         Dim Fpc As New System.Drawing.Text.PrivateFontCollection
         Fpc.AddFontFile(Application.StartupPath & "\Parts\" & BaseFontName)
         MyFont = New Font(Fpc.Families(0), 12.5!)
-        Dim Getsugaku11 As New Font("メイリオ", FontSize)
+        Dim MeiryoFont As New Font("メイリオ", FontSize)
         For Each IndividualList As String In AdviceData
             Dim Cells As String() = IndividualList.Split("#")
             For Each Cell As String In Cells
@@ -871,7 +869,7 @@ ErrMsg:
                 Dim Ltrs As String = Data(0)
                 Dim FontStyle As String = Data(1)
                 Dim Ft As Font
-                If FontStyle = MyF Then : Ft = MyFont : Else : Ft = Getsugaku11 : End If
+                If FontStyle = MyF Then : Ft = MyFont : Else : Ft = MeiryoFont : End If
                 Dim SCRNum As String = Data(2)
                 Dim OneBrush As Brush
                 Select Case SCRNum
@@ -888,7 +886,7 @@ ErrMsg:
                 e.Graphics.DrawString(Ltrs, Ft, OneBrush, EX, EY)
             Next
         Next
-        Fpc.Dispose() : MyFont.Dispose() : Getsugaku11.Dispose()
+        Fpc.Dispose() : MyFont.Dispose() : MeiryoFont.Dispose()
     End Sub
 
 #Region "縦スクロールバーの再表示"
