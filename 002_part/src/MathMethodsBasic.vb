@@ -168,7 +168,6 @@ Module MathMethodsBasic
         If Type = 0 AndAlso Fm.EndsWith("=+0") Then Exit Sub
 
         If Type = 1 AndAlso Fm.EndsWith("=+0") Then
-            Dim i = Fm.IndexOf("=")
             ' This removes only the "+0", so the right side then contributes no terms.
             Fm = Fm.Substring(0, Fm.Length - 2)
         End If

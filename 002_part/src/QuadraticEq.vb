@@ -140,7 +140,6 @@ Public Class QuadraticEq
         Dim a As Integer
         Dim b As Integer
         Dim c As Integer
-        Dim z As Integer
 
         ' The first x² term is dropped so the next search sees only first-degree terms. When none
         ' remains there is no x term, and METHOD 1 (square roots) is chosen without computing the
@@ -166,14 +165,12 @@ Public Class QuadraticEq
         c = 0
         For Each s As String In ELMNT
             If Not s.Contains("x²") And s.Contains("x") Then
-                z = ELMNT.IndexOf(s)
-                b = MathMethodsBasic.CoTrim(ELMNT(z))
+                b = MathMethodsBasic.CoTrim(s)
             End If
             ' The "=" marker and the "+0" right side are not constant terms and are skipped when
             ' looking for c.
             If Not s.Contains("x") And s <> "=" And s <> "+0" Then
-                z = ELMNT.IndexOf(s)
-                c = MathMethodsBasic.CoTrim(ELMNT(z))
+                c = MathMethodsBasic.CoTrim(s)
             End If
         Next
         Dim d As Integer = -b
@@ -1424,11 +1421,7 @@ ShowAnswer:
     ''' coefficient positive.
     ''' </summary>
     Private Function GetSmartDivisor(Fm As String) As Integer
-        Dim N(2) As Integer
-        Dim N1 As Integer() = GetCoefficientsOfQuadraticEq(Fm)
-        N(0) = N1(0)
-        N(1) = N1(1)
-        N(2) = N1(2)
+        Dim N As Integer() = GetCoefficientsOfQuadraticEq(Fm)
         Dim Divisor As Integer
         Divisor = MathMethodsBasic.GCD(N(0), N(1))
         Divisor = MathMethodsBasic.GCD(Divisor, N(2))
@@ -1551,11 +1544,7 @@ ShowAnswer:
     ''' </summary>
     Private Function Smart(Fm As String) As String
 
-        Dim N(2) As Integer
-        Dim N1 As Integer() = GetCoefficientsOfQuadraticEq(Fm)
-        N(0) = N1(0)
-        N(1) = N1(1)
-        N(2) = N1(2)
+        Dim N As Integer() = GetCoefficientsOfQuadraticEq(Fm)
         Dim GCD1(1) As Integer
         GCD1(0) = MathMethodsBasic.GCD(N(0), N(1))
         GCD1(1) = N(2)
@@ -1582,11 +1571,7 @@ ShowAnswer:
         Return Fm
     End Function
     Private Function CanBeSmart(Fm As String) As Boolean
-        Dim N(2) As Integer
-        Dim N1 As Integer() = GetCoefficientsOfQuadraticEq(Fm)
-        N(0) = N1(0)
-        N(1) = N1(1)
-        N(2) = N1(2)
+        Dim N As Integer() = GetCoefficientsOfQuadraticEq(Fm)
         If MathMethodsBasic.GCD(MathMethodsBasic.GCD(N(0), N(1)), N(2)) > 1 Then
             Return True
         Else
@@ -1629,10 +1614,10 @@ ShowAnswer:
         Q(0) = D(0) * D1(1)
         Q(1) = D(1) * D1(0)
 
-        Dim Lclm As Integer
-        Lclm = MathMethodsBasic.GCD(Q(0), Q(1))
-        Q(0) = Q(0) \ Lclm
-        Q(1) = Q(1) \ Lclm
+        Dim GCM As Integer
+        GCM = MathMethodsBasic.GCD(Q(0), Q(1))
+        Q(0) = Q(0) \ GCM
+        Q(1) = Q(1) \ GCM
 
         Dim rtnStr As String
         If Q(1) = 1 Then
@@ -1907,34 +1892,33 @@ ShowAnswer:
         MathMethodsBasic.CombineLikeTerms(Fm, 0)
         MathMethodsBasic.TakeApart(Fm)
         Dim ss As String() = MathMethodsBasic.Element
-        Dim eAtI As Integer = System.Array.IndexOf(ss, "=")
         Fm = ""
-        Dim leftHandSide As String = ""
-        Dim rightHandSide As String = ""
+        Dim Solution As String = ""
+        Dim XCoefficient As String = ""
         Dim I As Integer
 
         For I = 0 To ss.Length - 1
             If ss(I).Contains("x") Then
-                rightHandSide = MathMethodsBasic.CoTrim(ss(I))
+                XCoefficient = MathMethodsBasic.CoTrim(ss(I))
                 ss(I) = ""
             End If
         Next
         ' The constant is whichever of the first two elements was not the x term. Its sign is
         ' changed and it is divided by the x coefficient, so "2x+3=0" gives x=-3/2.
-        Dim leftHandSide_1and4 As String = ""
+        Dim MovedConstant As String = ""
         If ss.Length = 4 Then
             If ss(0) <> "" Then
-                leftHandSide_1and4 = MathMethodsBasic.SignChange(ss(0))
+                MovedConstant = MathMethodsBasic.SignChange(ss(0))
             Else
-                leftHandSide_1and4 = MathMethodsBasic.SignChange(ss(1))
+                MovedConstant = MathMethodsBasic.SignChange(ss(1))
             End If
 
-            leftHandSide = "x" & "=" & Div(leftHandSide_1and4, rightHandSide)
+            Solution = "x" & "=" & Div(MovedConstant, XCoefficient)
         ElseIf ss.Length = 3 Then
             ' Three elements means there is no constant, so x = 0.
-            leftHandSide = "x=+0"
+            Solution = "x=+0"
         End If
-        Return leftHandSide
+        Return Solution
     End Function
 
     ''' <summary>
