@@ -175,7 +175,7 @@ Public Class BuildQuestion
     ''' Collects every equation of each section for the course, in file order, with no random
     ''' selection.
     ''' </summary>
-    Private Sub casucade(ByVal Course As String)
+    Private Sub Cascade(ByVal Course As String)
         Dim s As String = My.Resources.quadratic
         s = s.Replace(vbCrLf, "@")
         Dim l As List(Of String) = s.Split("@").ToList

@@ -43,15 +43,15 @@ Public Class IsQuadratic
         r = New Regex("^[-+]\d+xx([-+]\d+x)?([-+]\d+)?=\+0$")
         If r.IsMatch(Fm) Then
             Me.IsOK = True
-            Dim Coeffcients() As Integer = Me.GetCoefficientsOfQuadraticEq(Fm)
-            Dim a = Coeffcients(0)
-            Dim b = Coeffcients(1)
-            Dim c = Coeffcients(2)
+            Dim Coefficients() As Integer = Me.GetCoefficientsOfQuadraticEq(Fm)
+            Dim a = Coefficients(0)
+            Dim b = Coefficients(1)
+            Dim c = Coefficients(2)
             ' With a=1, b=-5 and c=6, D=25-24=1.
             Dim D As Integer = b ^ 2 - 4 * a * c
             Select Case MyMethod
-                Case 1 '平方完成
-                Case 2 '解の公式
+                Case 1 '推奨
+                Case 2 '平方根の考え
                 Case 3 '因数分解
                     If D >= 0 Then
                         ' Converting to Integer rounds the root, and squaring it back tests for a
