@@ -40,14 +40,11 @@ Public Class IsOKAsFormula
             ErrorMessage.Add("数式に使われない文字が含まれています。例「" & FmFound.ToString & "」")
         End If
 
-        '/ 0.
         Dim Fm1 = Fm
-        '/ 1.
         Dim FilterVar = New Regex("[-+*÷=a-z()²³⁴⁵⁶⁷⁸⁹]")  '※⁰は数ではないので入れない。
         ' Every operator, letter, bracket and superscript becomes a comma, so only number literals
         ' remain; "." and "/" stay, so "3x+1/2=0" becomes "3,1/2,0" after the collapse below.
         Fm = FilterVar.Replace(Fm, ",")
-        '/ 2. 
         Do Until Fm.Contains(",,") = False
             Fm = Fm.Replace(",,", ",")
         Loop
@@ -87,11 +84,8 @@ Public Class IsOKAsFormula
             ErrorMessage.Add("「=」が" & EqualCount & "個あります。")
         End If
 
-        ''【フローチャート】【 / 3. 】の前に
-        '/ 準備
         Side = ""
 
-        '/ 2.
         'Case「カッコの数が左右で異なる」の時
         If Me.IsOKBracketCount(Fm) = False Then
             IsCorrect = False
@@ -100,7 +94,6 @@ Public Class IsOKAsFormula
             If Side = "" Then ErrorMessage.Add("「(」と「)」の数が一致していません。") Else ErrorMessage.Add(Side & "で「(」と「)」の数が一致していません。")
         End If
 
-        '/ 3. 
         Dim FilterTop = New Regex("[=)+*÷./²³⁴⁵⁶⁷⁸⁹]")
         ' Fm must not be empty, because Substring throws on a zero-length string. A leading "-" or
         ' "(" is allowed.
@@ -111,7 +104,6 @@ Public Class IsOKAsFormula
             ErrorMessage.Add("「" & FTopFound.Value & "」が式の始めにあります。")
         End If
 
-        '/ 4. 
         Dim FilterLast = New Regex("[-+*÷=(./]")
         Dim FmLast = Fm.Substring(Fm.Length - 1, 1)
         If FilterLast.IsMatch(FmLast) = True Then
@@ -120,7 +112,6 @@ Public Class IsOKAsFormula
             ErrorMessage.Add("「" & FLastFound.Value & "」が式の終わりにあります。")
         End If
 
-        '/ 5. 
         Dim FilterBad(6) As Regex
         ' A coefficient must come before its variable: "2x" passes, "x2" fails.
         FilterBad(0) = New Regex("[a-z][0-9.]")                '例 「a2」「x2y.z3」
@@ -148,7 +139,6 @@ Public Class IsOKAsFormula
         Next
 
 
-        '/ 6.
         '　1. 該当部分のカッコ内部に数字のみが含まれている場合
         '　　ア. 0 , .小数 ,/を含む分数以外の最大公約数（整数は含める。例 - 2 +4/-6/-810は最大公約数２。)が2以上となるもの
         '　　イ. 冗長なカッコ例 (15) , (+3) , (0.1) , (2.0) , (0. , .), (0/1)

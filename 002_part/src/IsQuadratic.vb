@@ -14,7 +14,6 @@ Public Class IsQuadratic
         '7. (平方完成で解ける場合)()|²|±2|.解を持たない時 ,警告表示。
         Me.Main(Fm, MyMethod)
     End Sub
-    '６．
     Public Function ResultIsQuadratic() As Boolean
         Return Me.IsOK
     End Function
@@ -119,7 +118,6 @@ Public Class IsQuadratic
             Fm = Fm.Replace(BasePowerFm, BaseFm & BaseFm)
         Loop
     End Sub
-    '６．
     Private Function GetCoefficientsOfQuadraticEq(ByVal Fm As String) As Integer()
         'Me.Main()の最後に使う
         's(Restore(Fm)は済んでいることを前提とする)

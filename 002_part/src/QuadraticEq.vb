@@ -1275,7 +1275,6 @@ ShowAnswer:
         Dim RightHandSide As String
         Dim VarB As Boolean
         'Fmを渡すと、標準の２次方程式に変換する。
-        'ぱーと１
         IndexOfEqSign = Fm.IndexOf("=")
         ' Like terms on each side are combined before the sides are compared or moved.
         LeftHandSide = Fm.Substring(0, IndexOfEqSign)
@@ -1305,7 +1304,6 @@ ShowAnswer:
             Fm = MathMethodsBasic.Make(Fm)
             RightAns.Add(Fm)
         End If
-        'ぱーと２
         If Not Fm.Contains("(") AndAlso Not LeftHandSide.Contains("²") AndAlso RightHandSide.Contains("²") Then
             ' The sides are swapped only when there are no brackets and x² appears on the right
             ' side alone.
@@ -1314,7 +1312,6 @@ ShowAnswer:
             Fm = RightHandSide & "=" & LeftHandSide
             RightAns.Add(Fm)
         End If
-        'ぱーと３
         '括弧をはずす
         If Fm.Contains("(") Then
             ' Brackets are expanded before the right side is moved, so plain terms are moved.
@@ -1325,7 +1322,6 @@ ShowAnswer:
             Fm = MathMethodsBasic.Make(Fm)
             RightAns.Add(Fm)
         End If
-        'ぱーと４
         'また同類項をまとめる
         IndexOfEqSign = Fm.IndexOf("=")
         LeftHandSide = Fm.Substring(0, IndexOfEqSign)
@@ -1356,7 +1352,6 @@ ShowAnswer:
             RightAns.Add(Fm)
         End If
 
-        'ぱーと５
         '右辺を左辺に移項する
 
         IndexOfEqSign = Fm.IndexOf("=")
@@ -1368,7 +1363,6 @@ ShowAnswer:
             Fm = MathMethodsBasic.Make(Fm)
             RightAns.Add(Fm)
         End If
-        'ぱーと６
         '同類項をまとめる
         IndexOfEqSign = Fm.IndexOf("=")
         LeftHandSide = Fm.Substring(0, IndexOfEqSign)
@@ -1380,7 +1374,6 @@ ShowAnswer:
             Fm = MathMethodsBasic.Make(Fm)
             RightAns.Add(Fm)
         End If
-        'ぱーと７
         'ソートして表記する
         If IsStandard(Fm) = False Then
             Msg.Add("整理して２次方程式の標準型にすると")
@@ -1390,7 +1383,6 @@ ShowAnswer:
             Fm = MathMethodsBasic.Make(Fm)
             RightAns.Add(Fm)
         End If
-        'ぱーと８
         '係数が公約数をもつ場合の変形  -3x²-15x+12=0 => x²+5x-4=0
         If Math.Abs(GetSmartDivisor(Fm)) <> 1 Then
             ' The divisor carries the sign of a: -3x²-15x+12=0 has divisor -3 and becomes
@@ -1403,7 +1395,6 @@ ShowAnswer:
             Fm = MathMethodsBasic.Make(Fm)
             RightAns.Add(Fm)
         End If
-        'ぱーと９
         'a<0の場合,a>0とするため両辺に-1 を掛ける
         If Fm.Substring(0, 1) = "-" Then
             ' Still reached when a is negative and no common divisor is above 1, as in -x²+2x+5=0.
